@@ -287,7 +287,7 @@ End Class
             ' The keys are copied first so the loop walks a fixed snapshot of the names.
             Dim _Nombres = New List(Of String)(_Miembros.Keys)
             Dim _TieneLider As Boolean = False
-            For Each _Nombre In _Nombres
+            For Each _Nombre As String In _Nombres
                 If _Miembros.ContainsKey(_Nombre) Then
                     Dim _Miembro = _Miembros(_Nombre)
                     If Not IsNothing(_Miembro) Then

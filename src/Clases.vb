@@ -11,6 +11,10 @@ Public Class Clases
         Mago
         Sacerdote
         Brujo
+        Cazador
+        Hechicero
+        Nigromante
+        Alquimista
     End Enum
     Public Class Clase
         Public _Nombre As String
