@@ -107,7 +107,7 @@ Partial Public Class Mision
                     End If
 
                 Case CasoMision.FusionarElemento
-                    If _JoyasFusionadas >= _JoyasPorFusionar Then
+                    If _ElementosFusionados >= _ElementosPorFusionar Then
                         _Completa = True
                     End If
 

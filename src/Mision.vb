@@ -270,7 +270,7 @@ Partial Public Class Mision
             "Objetivo: <18CE34>Mata <18CE34>12 <18CE34>Espectros <18CE34>y <18CE34>12 <18CE34>Fenixs."
 
             _Misiones(_IdMision)._CreepsIdCantidad(IdCreep.Espectro) = 12
-            _Misiones(_IdMision)._CreepsIdCantidad(_IdMision) = 12
+            _Misiones(_IdMision)._CreepsIdCantidad(IdCreep.Fenix) = 12
 
             _Misiones(_IdMision)._NivelesPermitidos = {19, 100}.ToList
             _Misiones(_IdMision)._PremioExp = 1301760.0F * _MultiplicadorExp
