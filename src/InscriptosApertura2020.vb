@@ -25,9 +25,9 @@ Public Class InscriptosApertura2020
     ''' </summary>
     <DataContract()> _
     Public Enum Estado
-        <DataMember()> Nada = 0
-        <DataMember()> Esperando = 1
-        <DataMember()> Inscripto = 2
+        <EnumMember()> Nada = 0
+        <EnumMember()> Esperando = 1
+        <EnumMember()> Inscripto = 2
     End Enum
 #End Region
 

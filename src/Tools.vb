@@ -366,19 +366,19 @@ End Class
     End Enum
     <DataContractAttribute()> _
     Public Enum TipoItem
-        <DataMember()> Nada = 0
-        <DataMember()> Items = 1
-        <DataMember()> Hechizos = 2
-        <DataMember()> Consumibles = 3
-        <DataMember()> Recursos = 4
-        <DataMember()> Pasaje = 5
-        <DataMember()> Joya = 6
-        <DataMember()> Elemento = 7
-        <DataMember()> Sorpresa = 8
-        <DataMember()> Skin = 9
-        <DataMember()> Tinte = 10
-        <DataMember()> Alas = 11
-        <DataMember()> ObjetoPrecioso = 12
+        <EnumMember()> Nada = 0
+        <EnumMember()> Items = 1
+        <EnumMember()> Hechizos = 2
+        <EnumMember()> Consumibles = 3
+        <EnumMember()> Recursos = 4
+        <EnumMember()> Pasaje = 5
+        <EnumMember()> Joya = 6
+        <EnumMember()> Elemento = 7
+        <EnumMember()> Sorpresa = 8
+        <EnumMember()> Skin = 9
+        <EnumMember()> Tinte = 10
+        <EnumMember()> Alas = 11
+        <EnumMember()> ObjetoPrecioso = 12
     End Enum
     Public Enum TipoObjeto
         Nada = 0
@@ -394,13 +394,13 @@ End Class
     End Enum
     <DataContractAttribute()> _
     Public Enum TipoNPC
-        <DataMember()> Nada = 0
-        <DataMember()> Venta = 1
-        <DataMember()> Deposito = 2
-        <DataMember()> Misiones = 3
-        <DataMember()> Pasajes = 4
-        <DataMember()> Duelos = 5
-        <DataMember()> Mercader = 6
+        <EnumMember()> Nada = 0
+        <EnumMember()> Venta = 1
+        <EnumMember()> Deposito = 2
+        <EnumMember()> Misiones = 3
+        <EnumMember()> Pasajes = 4
+        <EnumMember()> Duelos = 5
+        <EnumMember()> Mercader = 6
     End Enum
     ''' <summary>
     ''' No member is 0, so an uninitialised Atributo holds an unnamed value.
