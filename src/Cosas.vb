@@ -34,7 +34,7 @@ Public Class ValorPorc
             _Res += _Valor
             ' "/" yields a Double, and assigning it back to Integer rounds half to even. For
             ' example, 5 percent of 50 is 2.5 and is stored as 2, while _Valor 10 plus 20 percent
-            ' of 200 gives 60.
+            ' of 200 gives 50.
             _Res += _Porcentaje / 100 * _ValorFijo
         Catch ex As Exception
 
