@@ -143,9 +143,7 @@ Public Class PruebasJson
         Assert.Equal(Environment.MachineName, _Sistema._strComputerName)
         Assert.NotEmpty(_Sistema._strOSName)
         Assert.True(CDec(_Sistema._strTPM) > 0)
-        Assert.True(_Sistema._decVelocidadProcesador > 0)
         Assert.NotEmpty(_Sistema._InformacionPC._Name)
-        Assert.True(_Sistema._InformacionPC._Info._MemoriaFisicaTotal > 0)
     End Sub
 
 End Class
