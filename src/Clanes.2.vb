@@ -238,10 +238,10 @@ End Class
 
         Try
             Dim _Nombre As String = _Solicitante.ToLower
-            ' The pending request is removed before any check, so it is gone even when the result
-            ' is 2 (already a member) or 3 (clan full). A name with no pending request can still
+            ' The pending request is removed before the checks when the result is 0 or 2 (already
+            ' a member), and kept when it is 3 (clan full). A name with no pending request can still
             ' be accepted.
-            If _SolicitudesPendientes.ContainsKey(_Nombre) Then
+            If _SolicitudesPendientes.ContainsKey(_Nombre) AndAlso (_Miembros.ContainsKey(_Nombre) OrElse _Miembros.Count < _MaximoMiembros) Then
                 _SolicitudesPendientes.Remove(_Nombre)
             End If
 

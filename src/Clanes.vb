@@ -53,7 +53,8 @@ Imports System.Runtime.Serialization
     ''' </returns>
     Public Function AceptarMiembro(_PJQueAcepta As String, _PJAceptado As String, _NombreClan As String) As Integer
 
-        ' Result 1 covers a missing clan, a lack of permission and any exception alike.
+        ' Result 1 covers a missing clan, a lack of permission, a name with no pending request or
+        ' already in the clan, and any exception alike.
         Dim _Resultado As Integer = 1 'Ni idea
         Try
             Dim _Clan As Clan = Clan(_NombreClan)
@@ -63,18 +64,18 @@ Imports System.Runtime.Serialization
                     Dim _Clase As String = ""
                     Dim _Raza As String = ""
 
-                    ' The request is taken out before the capacity check, so when the clan is full
-                    ' it is removed anyway and 2 is returned. A name with no pending request is
-                    ' still admitted, with an empty class and race.
+                    ' Only a pending request from a player who is not yet a member is admitted, and
+                    ' the request is taken out only when the player joins, so a full clan keeps it.
                     If _Clan._SolicitudesPendientes.ContainsKey(_PJAceptado.ToLower) = True Then
                         _Clase = _Clan._SolicitudesPendientes(_PJAceptado.ToLower)._Clase
                         _Raza = _Clan._SolicitudesPendientes(_PJAceptado.ToLower)._Raza
-                        _Clan._SolicitudesPendientes.Remove(_PJAceptado.ToLower)
                     End If
 
                     ' This is a strict less-than, so with 50 members the next applicant is
                     ' refused.
-                    If _Clan._Miembros.Count < _MaximoMiembros Then
+                    If _Clan._SolicitudesPendientes.ContainsKey(_PJAceptado.ToLower) = False OrElse _Clan._Miembros.ContainsKey(_PJAceptado.ToLower) = True Then
+                        _Resultado = 1
+                    ElseIf _Clan._Miembros.Count < _MaximoMiembros Then
 
                         Dim _Miembro As New MiembroClan
                         _Miembro._Nombre = _PJAceptado
@@ -82,9 +83,8 @@ Imports System.Runtime.Serialization
                         _Miembro._Raza = _Raza
                         _Miembro._Jerarquia = JerarquiaClan.Forastero
                         _Miembro._SeteoOk = True
-                        ' The indexer overwrites an existing entry, so accepting a current member
-                        ' resets their rank to Forastero.
                         _Clan._Miembros(_PJAceptado.ToLower) = _Miembro
+                        _Clan._SolicitudesPendientes.Remove(_PJAceptado.ToLower)
 
                         _Resultado = 0
 

@@ -18,14 +18,15 @@
     Public _SeteoOk As Boolean = False
     Public Sub New()
         Try
-            _FechaString = Date.Now.ToShortDateString
-            _HoraString = Date.Now.ToLongTimeString
-            _Año = Date.Now.Year
-            _Mes = Date.Now.Month
-            _Dia = Date.Now.Day
-            _Hora = Date.Now.Hour
-            _Minuto = Date.Now.Minute
-            _Segundo = Date.Now.Second
+            Dim _Ahora As Date = Date.Now
+            _FechaString = _Ahora.ToShortDateString
+            _HoraString = _Ahora.ToLongTimeString
+            _Año = _Ahora.Year
+            _Mes = _Ahora.Month
+            _Dia = _Ahora.Day
+            _Hora = _Ahora.Hour
+            _Minuto = _Ahora.Minute
+            _Segundo = _Ahora.Second
             _SeteoOk = True
         Catch ex As Exception
         End Try

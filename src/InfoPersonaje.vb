@@ -40,4 +40,20 @@ Public Class InfoPersonaje
 
 #End Region
 
+#Region "Serializacion"
+
+    ''' <summary>
+    ''' Deserialization skips the field initializers, so the party counters start again at zero here.
+    ''' </summary>
+    <OnDeserializing()> _
+    Private Sub AlDeserializar(_Contexto As StreamingContext)
+        Try
+            _InfoEnParty = New InfoEnParty
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+#End Region
+
 End Class

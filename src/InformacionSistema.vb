@@ -29,6 +29,7 @@ Public Class InformacionSistema
         Try
             Dim objManagementObject As New ManagementObject
             Dim objManagementObjectSearcher As New ManagementObjectSearcher
+            objManagementObjectSearcher.Dispose()
             objManagementObjectSearcher = New ManagementObjectSearcher("SELECT * FROM Win32_OperatingSystem")
 
             ' If a query returns several instances, the last one's values win.
@@ -40,6 +41,7 @@ Public Class InformacionSistema
             Next
             'End objetos del sistema operativo
 
+            objManagementObjectSearcher.Dispose()
             objManagementObjectSearcher = New ManagementObjectSearcher("SELECT * FROM Win32_ComputerSystem")
             For Each objManagementObject In objManagementObjectSearcher.Get
                 _strManufacturer = objManagementObject("manufacturer").ToString.Trim
@@ -50,6 +52,7 @@ Public Class InformacionSistema
             Next
             'End objetos del Sistema
 
+            objManagementObjectSearcher.Dispose()
             objManagementObjectSearcher = New ManagementObjectSearcher("SELECT * FROM Win32_Processor")
 
             For Each objManagementObject In objManagementObjectSearcher.Get

@@ -8,21 +8,22 @@ Public Class Posts
         Try
             ' Empty JSON sends nothing and returns "".
             If _JsonSerializado <> "" Then
-                Dim request As New WebClient
-                request.Headers.Clear()
-                request.Encoding = System.Text.Encoding.UTF8
-                request.Headers(HttpRequestHeader.ContentType) = "application/json"
-                For Each Header As String In _Headers
-                    ' Entries are "Name/Value"; text after a second "/" is dropped, and an entry
-                    ' without "/" makes the call return "".
-                    request.Headers(Header.Split("/"c)(0)) = Header.Split("/"c)(1)
-                Next
+                Using request As New WebClient
+                    request.Headers.Clear()
+                    request.Encoding = System.Text.Encoding.UTF8
+                    request.Headers(HttpRequestHeader.ContentType) = "application/json"
+                    For Each Header As String In _Headers
+                        ' Entries are "Name/Value"; text after a second "/" is dropped, and an entry
+                        ' without "/" makes the call return "".
+                        request.Headers(Header.Split("/"c)(0)) = Header.Split("/"c)(1)
+                    Next
 
-                ' HTTP errors also return "".
-                Try
-                    resul = request.UploadString(_UrlPost, "POST", _JsonSerializado)
-                Catch ex As WebException
-                End Try
+                    ' HTTP errors also return "".
+                    Try
+                        resul = request.UploadString(_UrlPost, "POST", _JsonSerializado)
+                    Catch ex As WebException
+                    End Try
+                End Using
             End If
         Catch ex As Exception
 

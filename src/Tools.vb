@@ -74,19 +74,20 @@ Public Class Tools
     Public Shared Function NombreArchivoSegunHora() As String
         Dim Ret As String = ""
         Try
-            Ret &= DateTime.Now.Year.ToString.PadLeft(4, "0"c)
+            Dim _Ahora As DateTime = DateTime.Now
+            Ret &= _Ahora.Year.ToString.PadLeft(4, "0"c)
 
-            Ret &= DateTime.Now.Month.ToString.PadLeft(2, "0"c)
+            Ret &= _Ahora.Month.ToString.PadLeft(2, "0"c)
 
-            Ret &= DateTime.Now.Day.ToString.PadLeft(2, "0"c)
+            Ret &= _Ahora.Day.ToString.PadLeft(2, "0"c)
 
-            Ret &= DateTime.Now.Hour.ToString.PadLeft(2, "0"c)
+            Ret &= _Ahora.Hour.ToString.PadLeft(2, "0"c)
 
-            Ret &= DateTime.Now.Minute.ToString.PadLeft(2, "0"c)
+            Ret &= _Ahora.Minute.ToString.PadLeft(2, "0"c)
 
-            Ret &= DateTime.Now.Second.ToString.PadLeft(2, "0"c)
+            Ret &= _Ahora.Second.ToString.PadLeft(2, "0"c)
 
-            Ret &= DateTime.Now.Millisecond.ToString.PadLeft(4, "0"c)
+            Ret &= _Ahora.Millisecond.ToString.PadLeft(4, "0"c)
         Catch ex As Exception
             Ret = ""
         End Try
@@ -304,9 +305,9 @@ End Class
     End Enum
     <DataContract()> _
     Public Enum TipoClima
-        <DataMember()> Despejado = 0
-        <DataMember()> Nublado = 1
-        <DataMember()> Lluvia = 2
+        <EnumMember()> Despejado = 0
+        <EnumMember()> Nublado = 1
+        <EnumMember()> Lluvia = 2
     End Enum
     ''' <summary>
     ''' Nada is 99, not 0, so an unassigned Matiz holds Original.

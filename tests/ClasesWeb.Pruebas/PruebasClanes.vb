@@ -36,6 +36,11 @@ Public Class PruebasClanes
         Assert.Equal(0, _Clanes.RechazarMiembro("Zoe", "Bea", "Tormenta"))
         Assert.Equal(1, _Clanes.RechazarMiembro("Zoe", "Bea", "Tormenta"))
         Assert.Equal(1, _Clanes.AceptarMiembro("Zoe", "Ana", "Otro"))
+        Assert.Equal(1, _Clanes.AceptarMiembro("Zoe", "Max", "Tormenta"))
+        Assert.Equal(0, _Clan.AgregarSolicitudUnion("Zoe", "Mago", "Elfo"))
+        Assert.Equal(1, _Clanes.AceptarMiembro("Zoe", "Zoe", "Tormenta"))
+        Assert.Equal({"Zoe"}, _Clan.Miembros)
+        Assert.Equal(JerarquiaClan.Lider, _Clan.JerarquiaMiembro("Zoe"))
 
         Assert.Equal(0, _Clan.AceptarSolicitud("Ana"))
         Assert.Equal(2, _Clan.AceptarSolicitud("ana"))
@@ -43,13 +48,15 @@ Public Class PruebasClanes
         Assert.Equal(1, _Clanes.RechazarMiembro("Ana", "Ana", "Tormenta"))
         Assert.Equal(1, _Clanes.CambiarJerarquiaMiembro("Ana", "Ana", JerarquiaClan.Lider, "Tormenta"))
 
+        Assert.Equal(0, _Clan.AgregarSolicitudUnion("Cid", "Mago", "Elfo"))
         For i As Integer = 3 To Clanes._MaximoMiembros
             Assert.Equal(0, _Clan.AceptarSolicitud("Pj" & i))
         Next
         Assert.Equal(Clanes._MaximoMiembros, _Clan.Miembros.Count)
-        Assert.Equal(3, _Clan.AgregarSolicitudUnion("Cid", "Mago", "Elfo"))
+        Assert.Equal(3, _Clan.AgregarSolicitudUnion("Dan", "Mago", "Elfo"))
         Assert.Equal(3, _Clan.AceptarSolicitud("Cid"))
         Assert.Equal(2, _Clanes.AceptarMiembro("Zoe", "Cid", "Tormenta"))
+        Assert.True(_Clan._SolicitudesPendientes.ContainsKey("cid"))
     End Sub
 
     <Fact>

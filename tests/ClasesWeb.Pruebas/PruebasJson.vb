@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization.Json
 
 Public Class PruebasJson
 
-    Private Shared Function IdaYVuelta(Of T)(_Objeto As T) As T
+    Friend Shared Function IdaYVuelta(Of T)(_Objeto As T) As T
         Dim _Serializador As New DataContractJsonSerializer(GetType(T))
         Using _Memoria As New MemoryStream
             _Serializador.WriteObject(_Memoria, _Objeto)
@@ -108,6 +108,7 @@ Public Class PruebasJson
 
         Dim _Vario As New NPCVario With {._Nombre = "Banquero", ._Tipo = TipoNPC.Deposito}
         Assert.Equal(TipoNPC.Deposito, IdaYVuelta(_Vario)._Tipo)
+        Assert.Equal(TipoClima.Lluvia, IdaYVuelta(TipoClima.Lluvia))
 
         Dim _Crafting As New NPC_Crafting With {._Profesion = NPC_Crafting.Profesion.Herrero}
         _Crafting.SetearItems("Espada,1/Tinte Azul,10")

@@ -9,6 +9,7 @@ Public Class PruebasPaquetes
         Assert.Equal(_Ana, _Info.Paquete)
         Assert.Equal(200, _Info._Items("ana")._InfoEnParty._DañosCuracionesHechas)
         Assert.Equal("m1", _Info._Items("ana")._Ubicacion.mapa)
+        Assert.Equal(_Ana.Replace("3/200/15@", "0/0/0@"), PruebasJson.IdaYVuelta(_Info).Paquete)
     End Sub
 
     <Fact>
