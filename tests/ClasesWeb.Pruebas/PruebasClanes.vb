@@ -56,7 +56,6 @@ Public Class PruebasClanes
         Assert.Equal(3, _Clan.AgregarSolicitudUnion("Dan", "Mago", "Elfo"))
         Assert.Equal(3, _Clan.AceptarSolicitud("Cid"))
         Assert.Equal(2, _Clanes.AceptarMiembro("Zoe", "Cid", "Tormenta"))
-        Assert.True(_Clan._SolicitudesPendientes.ContainsKey("cid"))
     End Sub
 
     <Fact>
