@@ -17,19 +17,7 @@
     ''' </summary>
     Public _SeteoOk As Boolean = False
     Public Sub New()
-        Try
-            Dim _Ahora As Date = Date.Now
-            _FechaString = _Ahora.ToShortDateString
-            _HoraString = _Ahora.ToLongTimeString
-            _Año = _Ahora.Year
-            _Mes = _Ahora.Month
-            _Dia = _Ahora.Day
-            _Hora = _Ahora.Hour
-            _Minuto = _Ahora.Minute
-            _Segundo = _Ahora.Second
-            _SeteoOk = True
-        Catch ex As Exception
-        End Try
+        Me.New(Date.Now)
     End Sub
     Public Sub New(ByVal _FechaPar As Date)
         Try
