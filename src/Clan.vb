@@ -37,14 +37,14 @@ Imports System.Runtime.Serialization
     End Sub
 
     Public Function Paquete() As String
-        Dim _Paquete_ As String = ""
+        Dim _Paquete As String = ""
         Try
-            _Paquete_ = _Nombre & "@" & _Trofeos
+            _Paquete = _Nombre & "@" & _Trofeos
         Catch ex As Exception
 
         End Try
 
-        Return _Paquete_
+        Return _Paquete
     End Function
 End Class
 
@@ -281,7 +281,7 @@ End Class
     Public Sub SetearNuevoLider()
         Try
             Dim _Jefes = New List(Of MiembroClan)
-            Dim _Miembros_ = New List(Of MiembroClan)
+            Dim _Maestros = New List(Of MiembroClan)
             Dim _Forasteros = New List(Of MiembroClan)
 
             ' The keys are copied first so the loop walks a fixed snapshot of the names.
@@ -295,7 +295,7 @@ End Class
                         ' nothing changes.
                         Select Case _Miembro._Jerarquia
                             Case JerarquiaClan.Jefe : _Jefes.Add(_Miembro)
-                            Case JerarquiaClan.Maestro : _Miembros_.Add(_Miembro)
+                            Case JerarquiaClan.Maestro : _Maestros.Add(_Miembro)
                             Case JerarquiaClan.Forastero : _Forasteros.Add(_Miembro)
                             Case JerarquiaClan.Lider : _TieneLider = True
                         End Select
@@ -316,8 +316,8 @@ End Class
                 End Try
 
                 Try
-                    If _Miembros_.Count > 0 Then
-                        _Miembros_(RandomEntre(0, _Miembros_.Count - 1))._Jerarquia = JerarquiaClan.Lider
+                    If _Maestros.Count > 0 Then
+                        _Maestros(RandomEntre(0, _Maestros.Count - 1))._Jerarquia = JerarquiaClan.Lider
                         Exit Sub
                     End If
                 Catch ex As Exception
@@ -398,8 +398,8 @@ End Class
         Dim _OK As Boolean = False
 
         Try
-            Dim _JerarquiasQuePuedenExpulsar = {JerarquiaClan.Lider, JerarquiaClan.Jefe}
-            If _JerarquiasQuePuedenExpulsar.Contains(JerarquiaMiembro(_PJ)) Then
+            Dim _JerarquiasQuePuedenDar = {JerarquiaClan.Lider, JerarquiaClan.Jefe}
+            If _JerarquiasQuePuedenDar.Contains(JerarquiaMiembro(_PJ)) Then
                 _OK = True
             End If
         Catch ex As Exception
@@ -415,8 +415,8 @@ End Class
         Dim _OK As Boolean = False
 
         Try
-            Dim _JerarquiasQuePuedenExpulsar = {JerarquiaClan.Lider, JerarquiaClan.Jefe}
-            If _JerarquiasQuePuedenExpulsar.Contains(JerarquiaMiembro(_PJ)) Then
+            Dim _JerarquiasQuePuedenManipular = {JerarquiaClan.Lider, JerarquiaClan.Jefe}
+            If _JerarquiasQuePuedenManipular.Contains(JerarquiaMiembro(_PJ)) Then
                 _OK = True
             End If
         Catch ex As Exception

@@ -63,13 +63,13 @@ Public Class JsonInfoServerPJ
     ''' Limpiar on either object empties both.
     ''' </summary>
     Public Function ObtenerInstancia() As JsonInfoServerPJ
-        Dim _Instacia As New JsonInfoServerPJ
+        Dim _Instancia As New JsonInfoServerPJ
         Try
-            _Instacia = CType(Me.MemberwiseClone(), JsonInfoServerPJ)
+            _Instancia = CType(Me.MemberwiseClone(), JsonInfoServerPJ)
         Catch ex As Exception
-            _Instacia = New JsonInfoServerPJ
+            _Instancia = New JsonInfoServerPJ
         End Try
-        Return _Instacia
+        Return _Instancia
     End Function
 
 #End Region

@@ -21,11 +21,11 @@ Public Class LogsErroresUsuarios
                 End If
             Next
             If Encontrado = False Then
-                Dim ok = New LogUsuario
+                Dim _LogUsuario = New LogUsuario
                 ' The stored name keeps the casing of the first error logged for that user.
-                ok._Nombre = _Log._Usuario
-                ok.AgregarError(_Log)
-                _Items.Add(ok)
+                _LogUsuario._Nombre = _Log._Usuario
+                _LogUsuario.AgregarError(_Log)
+                _Items.Add(_LogUsuario)
             End If
 
 

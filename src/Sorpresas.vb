@@ -15,22 +15,18 @@ Public Class Sorpresas
             Dim cjl1 As Caja
             Dim cjl2 As Caja
 
-            Dim latipo1 As Caja.Sorpresa
-            Dim latipo2 As Caja.Sorpresa
-            Dim latipo3 As Caja.Sorpresa
-            Dim latipo4 As Caja.Sorpresa
-            Dim latipo7 As Caja.Sorpresa
+            Dim latipo As Caja.Sorpresa
 
 
             Dim Lista As New List(Of Caja.Sorpresa)
 
 
             '///////////////////////////////////////////////////////////////////////////////
-            latipo1 = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
-            Lista.Add(latipo1)
+            latipo = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
+            Lista.Add(latipo)
 
-            latipo2 = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000000)
-            Lista.Add(latipo2)
+            latipo = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000000)
+            Lista.Add(latipo)
 
             cjl1 = New Caja("LuckyBox 1", "Contiene 10 Joyas Divinas y 1.000.000 monedas de Oro.", 2, Lista)
             ' Keys are lowercased names, so lookups must lowercase too, and a later box whose name
@@ -43,20 +39,20 @@ Public Class Sorpresas
 
             ' A new list is needed here because cjl1 holds Lista itself, and adding to Lista would
             ' also change LuckyBox 1.
-            latipo1 = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 20)
-            Lista2.Add(latipo1)
+            latipo = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 20)
+            Lista2.Add(latipo)
 
-            latipo7 = New Caja.Sorpresa("Joya Azul", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
-            Lista2.Add(latipo7)
+            latipo = New Caja.Sorpresa("Joya Azul", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
+            Lista2.Add(latipo)
 
-            latipo3 = New Caja.Sorpresa("Joya Roja", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
-            Lista2.Add(latipo3)
+            latipo = New Caja.Sorpresa("Joya Roja", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
+            Lista2.Add(latipo)
 
-            latipo4 = New Caja.Sorpresa("Joya Verde", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
-            Lista2.Add(latipo4)
+            latipo = New Caja.Sorpresa("Joya Verde", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10)
+            Lista2.Add(latipo)
 
-            latipo2 = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 2000000)
-            Lista2.Add(latipo2)
+            latipo = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 2000000)
+            Lista2.Add(latipo)
 
             cjl2 = New Caja("LuckyBox 2", "Contiene 20 Joyas Divinas, 10 Joyas Azules, 10 Joyas Verdes, 10 Joyas Rojas y 2.000.000 monedas de Oro.", 3, Lista2)
             _Cajas(cjl2._Nombre.ToLower) = cjl2
@@ -138,32 +134,30 @@ Public Class Sorpresas
     Private Shared Sub SetearYAgregarCajaReal()
         Try
 
-            Dim latipo5 As Caja.Sorpresa
-            Dim latipo6 As Caja.Sorpresa
-            Dim latipo7 As Caja.Sorpresa
+            Dim latipo As Caja.Sorpresa
 
-            Dim Lista3 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Dim cjl1 As Caja
+            Dim cjl As Caja
 
-            latipo5 = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 2)
-            Lista3.Add(latipo5)
+            latipo = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 2)
+            Lista.Add(latipo)
 
-            latipo7 = New Caja.Sorpresa("Joya Roja", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
-            Lista3.Add(latipo7)
+            latipo = New Caja.Sorpresa("Joya Roja", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
+            Lista.Add(latipo)
 
-            latipo5 = New Caja.Sorpresa("Joya Verde", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
-            Lista3.Add(latipo5)
+            latipo = New Caja.Sorpresa("Joya Verde", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
+            Lista.Add(latipo)
 
-            latipo6 = New Caja.Sorpresa("Joya Azul", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
-            Lista3.Add(latipo6)
+            latipo = New Caja.Sorpresa("Joya Azul", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 5)
+            Lista.Add(latipo)
 
-            latipo7 = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 300000)
-            Lista3.Add(latipo7)
+            latipo = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 300000)
+            Lista.Add(latipo)
 
 
-            cjl1 = New Caja("Caja Real", "Contiene 2 Joyas Divinas, 5 Joyas Azules, 5 Joyas Verdes, 5 Joyas Rojas y 300.000 monedas de Oro.", 1, Lista3)
-            _Cajas(cjl1._Nombre.ToLower) = cjl1
+            cjl = New Caja("Caja Real", "Contiene 2 Joyas Divinas, 5 Joyas Azules, 5 Joyas Verdes, 5 Joyas Rojas y 300.000 monedas de Oro.", 1, Lista)
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
 
         Catch ex As Exception
@@ -199,31 +193,31 @@ Public Class Sorpresas
             'CAJA FELIZ 
             Dim latipo As Caja.Sorpresa
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
             latipo = New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 1)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
             latipo = New Caja.Sorpresa("Joya Roja", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 2)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
             latipo = New Caja.Sorpresa("Joya Verde", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 2)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
             latipo = New Caja.Sorpresa("Joya Azul", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 2)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
             latipo = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 50000)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
             latipo = New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 2)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
             latipo = New Caja.Sorpresa("Pocion Azul 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
             latipo = New Caja.Sorpresa("Pocion Roja 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
             latipo = New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
-            cjl = New Caja("Caja Feliz", "", 1, Lista7)
+            cjl = New Caja("Caja Feliz", "", 1, Lista)
             _Cajas(cjl._Nombre.ToLower) = cjl
 
 
@@ -238,8 +232,8 @@ Public Class Sorpresas
     ''' </summary>
     Private Shared Sub SetearYAgregarPackLiga(ByVal _Liga As Clanes.Liga.Tipo, ByVal _Posicion As Byte)
         Try
-            Dim CantidadGema2 As Integer
-            Dim RangoPack2 As Integer
+            Dim Rareza As Integer
+            Dim RangoRunas As Integer
 
             Dim cjl As Caja
             Dim Lista As New List(Of Caja.Sorpresa)
@@ -268,19 +262,19 @@ Public Class Sorpresas
             End If
 
             'joyas divinas y runas elementales
-            Dim RangoPack3 As Integer = _Liga - 6
+            Dim RangoJoyas As Integer = _Liga - 6
 
-            If RangoPack3 > 0 Then
+            If RangoJoyas > 0 Then
 
-                Dim Cantidad1 As Integer = (3 * RangoPack3) - (_Posicion - 1)
+                Dim CantidadJoyas As Integer = (3 * RangoJoyas) - (_Posicion - 1)
 
-                Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, Cantidad1))
+                Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, CantidadJoyas))
 
-                RangoPack2 = _Liga - 9
+                RangoRunas = _Liga - 9
 
-                If RangoPack2 > 0 Then
-                    Dim Cantidad2 As Integer = (3 * RangoPack2) - (_Posicion - 1)
-                    Lista.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, Cantidad2))
+                If RangoRunas > 0 Then
+                    Dim CantidadRunas As Integer = (3 * RangoRunas) - (_Posicion - 1)
+                    Lista.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, CantidadRunas))
                 End If
 
             End If
@@ -297,9 +291,9 @@ Public Class Sorpresas
 
             ' "/" is floating division, so odd sums are halved and cut down. Value 10 gives 11 / 2
             ' = 5.5, truncated to 5, and value 9 gives 5 as well.
-            CantidadGema2 = Math.Truncate((_Liga + 1) / 2)
+            Rareza = Math.Truncate((_Liga + 1) / 2)
 
-            cjl = New Caja(_Nombre, "", CantidadGema2, Lista)
+            cjl = New Caja(_Nombre, "", Rareza, Lista)
             _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
@@ -314,18 +308,18 @@ Public Class Sorpresas
             'CAJA MAESTRA
             Dim latipo As Caja.Sorpresa
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
             ' Trophy and experience entries use TipoItem.Nada, so their kind is carried by Tipo
             ' alone.
             latipo = New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, _Trofeos)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
             latipo = New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, _Oro)
-            Lista7.Add(latipo)
+            Lista.Add(latipo)
 
             ' All three Caja Maestra boxes share rareza 2 and differ only in trophies and gold.
-            cjl = New Caja(_Nombre, "", 2, Lista7)
+            cjl = New Caja(_Nombre, "", 2, Lista)
             _Cajas(cjl._Nombre.ToLower) = cjl
 
 
@@ -337,16 +331,16 @@ Public Class Sorpresas
     Private Shared Sub SetearYAgregarCajaPackExp1()
         Try
             'packs de exp
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 1000000))
-            Dim aux5 As New Caja("Pack Exp I", "", 1, Lista7)
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 1000000))
+            Dim cjl As New Caja("Pack Exp I", "", 1, Lista)
             ' The description passed to the constructor is "" and is replaced here after
             ' construction.
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 1, se garantiza avanzar instantáneamente al nivel 20."
-            aux5._Precio = 25
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_I"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 1, se garantiza avanzar instantáneamente al nivel 20."
+            cjl._Precio = 25
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_I"
+            _Cajas(cjl._Nombre.ToLower) = cjl
         Catch ex As Exception
 
         End Try
@@ -354,14 +348,14 @@ Public Class Sorpresas
 
     Private Shared Sub SetearYAgregarCajaPackExp2()
         Try
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 4200000))
-            Dim aux5 As New Caja("Pack Exp II", "", 2, Lista7)
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 20, se garantiza avanzar instantáneamente al nivel 30."
-            aux5._Precio = 50
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_II"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 4200000))
+            Dim cjl As New Caja("Pack Exp II", "", 2, Lista)
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 20, se garantiza avanzar instantáneamente al nivel 30."
+            cjl._Precio = 50
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_II"
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
         End Try
@@ -369,14 +363,14 @@ Public Class Sorpresas
 
     Private Shared Sub SetearYAgregarCajaPackExp3()
         Try
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 17000000))
-            Dim aux5 As New Caja("Pack Exp III", "", 3, Lista7)
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 30, se garantiza avanzar instantáneamente al nivel 38."
-            aux5._Precio = 100
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_III"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 17000000))
+            Dim cjl As New Caja("Pack Exp III", "", 3, Lista)
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 30, se garantiza avanzar instantáneamente al nivel 38."
+            cjl._Precio = 100
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_III"
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
         End Try
@@ -384,14 +378,14 @@ Public Class Sorpresas
 
     Private Shared Sub SetearYAgregarCajaPackExp4()
         Try
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 46000000))
-            Dim aux5 As New Caja("Pack Exp IV", "", 4, Lista7)
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 40, se garantiza avanzar instantáneamente al nivel 45."
-            aux5._Precio = 200
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_IV"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 46000000))
+            Dim cjl As New Caja("Pack Exp IV", "", 4, Lista)
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 40, se garantiza avanzar instantáneamente al nivel 45."
+            cjl._Precio = 200
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_IV"
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
         End Try
@@ -399,14 +393,14 @@ Public Class Sorpresas
 
     Private Shared Sub SetearYAgregarCajaPackExp5()
         Try
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 140000000))
-            Dim aux5 As New Caja("Pack Exp V", "", 5, Lista7)
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 50, se garantiza avanzar instantáneamente al nivel 53."
-            aux5._Precio = 350
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_V"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 140000000))
+            Dim cjl As New Caja("Pack Exp V", "", 5, Lista)
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 50, se garantiza avanzar instantáneamente al nivel 53."
+            cjl._Precio = 350
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_V"
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
         End Try
@@ -414,14 +408,14 @@ Public Class Sorpresas
 
     Private Shared Sub SetearYAgregarCajaPackExp6()
         Try
-            Dim Lista7 As New List(Of Caja.Sorpresa)
-            Lista7.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 360000000))
-            Dim aux5 As New Caja("Pack Exp VI", "", 6, Lista7)
-            aux5._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
-            aux5._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 58, se garantiza avanzar instantáneamente al nivel 60."
-            aux5._Precio = 500
-            aux5._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_VI"
-            _Cajas(aux5._Nombre.ToLower) = aux5
+            Dim Lista As New List(Of Caja.Sorpresa)
+            Lista.Add(New Caja.Sorpresa("Experiencia", Caja.Sorpresa.Tipo.Experiencia, TipoItem.Nada, 360000000))
+            Dim cjl As New Caja("Pack Exp VI", "", 6, Lista)
+            cjl._Descripcion = "Sumamente eficaz para adelantar algunos niveles!."
+            cjl._Descripcion += "Por ejemplo: al consumir este pack y estando en nivel 58, se garantiza avanzar instantáneamente al nivel 60."
+            cjl._Precio = 500
+            cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_EXP_VI"
+            _Cajas(cjl._Nombre.ToLower) = cjl
 
         Catch ex As Exception
         End Try
@@ -431,25 +425,25 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 1000000))
 
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 5))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 5))
 
-            Lista7.Add(New Caja.Sorpresa("Pocion Azul 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 4000))
-            Lista7.Add(New Caja.Sorpresa("Pocion Roja 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 4000))
+            Lista.Add(New Caja.Sorpresa("Pocion Azul 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 4000))
+            Lista.Add(New Caja.Sorpresa("Pocion Roja 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 4000))
 
-            Lista7.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
-            Lista7.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
+            Lista.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
+            Lista.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
             ' Gold appears twice. This entry is a Recursos item and the one above is Consumibles,
             ' and the list keeps both because they differ only in TipoItem.
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
-            Lista7.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
+            Lista.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 2000))
 
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 500))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 500))
 
-            cjl = New Caja("Pack Combo I", "", 1, Lista7)
+            cjl = New Caja("Pack Combo I", "", 1, Lista)
             cjl._Precio = 50
             cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_COMBO_I"
 
@@ -465,22 +459,22 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 2200000))
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 10))
-            Lista7.Add(New Caja.Sorpresa("Pocion Azul 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 8000))
-            Lista7.Add(New Caja.Sorpresa("Pocion Roja 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 8000))
-            Lista7.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
-            Lista7.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
-            Lista7.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 2200000))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 10))
+            Lista.Add(New Caja.Sorpresa("Pocion Azul 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 8000))
+            Lista.Add(New Caja.Sorpresa("Pocion Roja 3", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 8000))
+            Lista.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
+            Lista.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
+            Lista.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 4000))
 
 
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 1000))
-            Lista7.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 1000))
+            Lista.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
 
-            cjl = New Caja("Pack Combo II", "", 2, Lista7)
+            cjl = New Caja("Pack Combo II", "", 2, Lista)
             cjl._Precio = 100
             cjl._LinkMercadoPago = "https://www.mercadopago.com.ar/checkout/v1/redirect?pref_id=PREF_ID_PACK_COMBO_II"
 
@@ -496,20 +490,20 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 5000000))
-            Lista7.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10))
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 20))
-            Lista7.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
-            Lista7.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
-            Lista7.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 5000000))
+            Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 10))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 20))
+            Lista.Add(New Caja.Sorpresa("Madera", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
+            Lista.Add(New Caja.Sorpresa("Piedra", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
+            Lista.Add(New Caja.Sorpresa("Diamante", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Recursos, 8000))
 
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 2000))
-            Lista7.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 2000))
+            Lista.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
 
-            cjl = New Caja("Pack HiSkin", "", 3, Lista7)
+            cjl = New Caja("Pack HiSkin", "", 3, Lista)
             cjl._Precio = 200
             ' Purchase is switched off for this pack and no payment link is set, so
             ' _LinkMercadoPago stays "".
@@ -527,16 +521,16 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 12000000))
-            Lista7.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 25))
-            Lista7.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 2))
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 40))
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 4000))
-            Lista7.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 12000000))
+            Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 25))
+            Lista.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 2))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 40))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 4000))
+            Lista.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
 
-            cjl = New Caja("Pack BeastSkin", "", 4, Lista7)
+            cjl = New Caja("Pack BeastSkin", "", 4, Lista)
             cjl._Precio = 400
             cjl._ComprasHabilitadas = False
 
@@ -551,16 +545,16 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 25000000))
-            Lista7.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 50))
-            Lista7.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 4))
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 70))
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 7000))
-            Lista7.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 25000000))
+            Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 50))
+            Lista.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 4))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 70))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 7000))
+            Lista.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
 
-            cjl = New Caja("Pack JiggySkin", "", 5, Lista7)
+            cjl = New Caja("Pack JiggySkin", "", 5, Lista)
             cjl._Precio = 700
             cjl._ComprasHabilitadas = False
 
@@ -576,17 +570,17 @@ Public Class Sorpresas
         Try
 
             Dim cjl As Caja
-            Dim Lista7 As New List(Of Caja.Sorpresa)
+            Dim Lista As New List(Of Caja.Sorpresa)
 
-            Lista7.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 50000000))
-            Lista7.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 100))
-            Lista7.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 8))
-            Lista7.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 100))
-            Lista7.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 10000))
-            Lista7.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
+            Lista.Add(New Caja.Sorpresa("Oro", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 50000000))
+            Lista.Add(New Caja.Sorpresa("Joya Divina", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Joya, 100))
+            Lista.Add(New Caja.Sorpresa("Runa Elemental", Caja.Sorpresa.Tipo.TipoItem, TipoItem.ObjetoPrecioso, 8))
+            Lista.Add(New Caja.Sorpresa("Runa de Resurreccion", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Consumibles, 100))
+            Lista.Add(New Caja.Sorpresa("Trofeos", Caja.Sorpresa.Tipo.Trofeos, TipoItem.Nada, 10000))
+            Lista.Add(New Caja.Sorpresa("Seal of Silence", Caja.Sorpresa.Tipo.TipoItem, TipoItem.Skin, 1))
 
 
-            cjl = New Caja("Pack RealSkin", "", 6, Lista7)
+            cjl = New Caja("Pack RealSkin", "", 6, Lista)
             cjl._Precio = 1000
             cjl._ComprasHabilitadas = False
 
