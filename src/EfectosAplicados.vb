@@ -25,12 +25,11 @@ Public Class EfectosAplicados
             ' Cleared first, so a Nothing packet, where Split throws, leaves the list empty. The
             ' empty piece after the last "/" fails TryParse and is skipped.
             _Lista.Clear()
-            Dim Partes() As String = (_Paquete.Split("/"))
+            Dim Partes() As String = _Paquete.Split("/")
             For Each Parte As String In Partes
-                Dim XValInt As Integer = 0
-                Dim XVal As Boolean = Integer.TryParse(Parte, XValInt)
-                If XVal = True Then
-                    _Lista.Add(CType(XValInt, Tipos))
+                Dim _Valor As Integer = 0
+                If Integer.TryParse(Parte, _Valor) Then
+                    _Lista.Add(CType(_Valor, Tipos))
                 End If
             Next
         Catch ex As Exception

@@ -28,9 +28,7 @@ Public Class InformacionSistema
         ' and later ones stay Nothing or 0.
         Try
             Dim objManagementObject As New ManagementObject
-            Dim objManagementObjectSearcher As New ManagementObjectSearcher
-            objManagementObjectSearcher.Dispose()
-            objManagementObjectSearcher = New ManagementObjectSearcher("SELECT * FROM Win32_OperatingSystem")
+            Dim objManagementObjectSearcher As New ManagementObjectSearcher("SELECT * FROM Win32_OperatingSystem")
 
             ' If a query returns several instances, the last one's values win.
             For Each objManagementObject In objManagementObjectSearcher.Get

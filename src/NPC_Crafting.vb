@@ -1,5 +1,3 @@
-Imports ClasesWeb.NPC_Crafting
-
 <System.Runtime.Serialization.DataContract()> _
 Public Class NPC_Crafting
     <System.Runtime.Serialization.DataMember()> Public _Nombre As String

@@ -168,7 +168,6 @@ Public Class Tools
     Public Shared Function RandomEntre(ByVal _Desde As Integer, ByVal _Hasta As Integer) As Integer
         Dim _RandomEntre As Integer = _Desde
         Try
-            Dim rdm As New Random
             If _Hasta > _Desde Then
                 _RandomEntre = Math.Truncate(GenRand() * (_Hasta - _Desde + 1)) + _Desde
             End If

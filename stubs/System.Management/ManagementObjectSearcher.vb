@@ -9,9 +9,6 @@ Public Class ManagementObjectSearcher
 
     Private _Consulta As String = ""
 
-    Public Sub New()
-    End Sub
-
     Public Sub New(ByVal _Query As String)
         _Consulta = _Query
     End Sub
