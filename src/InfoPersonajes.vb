@@ -71,8 +71,6 @@ Public Class InfoPersonajes
                             _personaje._Nombre = _unMiembro(0)
                             _personaje._Clase = _unMiembro(1)
                             _personaje._Raza = _unMiembro(2)
-                            ' The party counters are filled only from this text, since they are
-                            ' not part of the serialized data.
                             _personaje._Nivel = CInt(_unMiembro(3))
                             _personaje._Ubicacion = New Ubicacion(CInt(_unMiembro(4)), CInt(_unMiembro(5)), _unMiembro(6))
                             _personaje._VidaTotal = CInt(_unMiembro(7))
@@ -80,6 +78,8 @@ Public Class InfoPersonajes
                             _personaje._ManaTotal = CInt(_unMiembro(9))
                             _personaje._ManaActual = CInt(_unMiembro(10))
                             _personaje._AtributoPrincipal = _unMiembro(11)
+                            ' The party counters are filled only from this text, since they are
+                            ' not part of the serialized data.
                             _personaje._InfoEnParty._CriaturasMatadas = CInt(_unMiembro(12))
                             _personaje._InfoEnParty._DañosCuracionesHechas = CInt(_unMiembro(13))
                             _personaje._InfoEnParty._DañoRecibido = CInt(_unMiembro(14))
